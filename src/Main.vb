@@ -55,7 +55,7 @@ Public Class Main
             savepath = sav.FileName
             ' Must build the same name ConvertBMP writes, or the overwrite check tests a different
             ' file.
-            Dim f As New System.IO.FileInfo(savepath & "." & SaveImgFormat)
+            Dim f As New System.IO.FileInfo(savepath & "." & New ImageFormatConverter().ConvertFromString(SaveImgFormat).ToString())
             If f.Exists Then
                 MessageBox.Show("This file already exists.")
                 Exit Sub

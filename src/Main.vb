@@ -10,57 +10,66 @@ Public Class Main
     ''' </summary>
     Public Function ConvertBMP(ByVal BMPFullPath As String, ByVal imgFormat As ImageFormat) As Boolean
         Try
-            Dim bmp As New Bitmap(BMPFullPath)
-            Dim imgExtension As String = savepath
-            ' For the standard formats ToString gives the name, e.g. savepath "C:\out\pic" with
-            ' Png becomes "C:\out\pic.Png".
-            imgExtension = imgExtension & "." & imgFormat.ToString()
-            bmp.Save(imgExtension, imgFormat)
+            Using bmp As New Bitmap(BMPFullPath)
+                Dim imgExtension As String = savepath
+                ' For the standard formats ToString gives the name, e.g. savepath "C:\out\pic" with
+                ' Png becomes "C:\out\pic.Png".
+                imgExtension = imgExtension & "." & imgFormat.ToString()
+                bmp.Save(imgExtension, imgFormat)
+            End Using
             Return True
         Catch
             Return False
         End Try
     End Function
     Private Sub BtnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnOpen.Click
-        Dim opf As New OpenFileDialog()
-        Dim bmp As Bitmap
-        opf.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
-        opf.Title = "Choose Image"
-        opf.Filter = "All Files (*.*)|*.*|Bitmap (*.bmp)| *.bmp|Jpeg (*.jpg)| *.jpg|Gif (*.Gif)| *.Gif|Png (*.Png)| *.Png|MemoryBmp (*.MemoryBmp)| *.MemoryBmp|Tiff (*.Tiff)| *.Tiff|Wmf (*.Wmf)| *.Wmf|Emf (*.Emf)| *.Emf|Exif (*.Exif)| *.Exif"
-        If opf.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
-            Exit Sub
-        Else
-            BMPFullPath = opf.FileName
-            If BMPFullPath <> "" Then
-                bmp = System.Drawing.Bitmap.FromFile(BMPFullPath)
-                ' Only wider images switch to stretching; the mode is not reset here, so it stays
-                ' set for later images.
-                If bmp.Width > Me.Pbimage.Width Then Me.Pbimage.SizeMode = PictureBoxSizeMode.StretchImage
-                Me.Pbimage.Image = bmp
+        Using opf As New OpenFileDialog()
+            Dim bmp As Bitmap
+            opf.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
+            opf.Title = "Choose Image"
+            opf.Filter = "All Files (*.*)|*.*|Bitmap (*.bmp)| *.bmp|Jpeg (*.jpg)| *.jpg|Gif (*.Gif)| *.Gif|Png (*.Png)| *.Png|MemoryBmp (*.MemoryBmp)| *.MemoryBmp|Tiff (*.Tiff)| *.Tiff|Wmf (*.Wmf)| *.Wmf|Emf (*.Emf)| *.Emf|Exif (*.Exif)| *.Exif"
+            If opf.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
+                Exit Sub
+            Else
+                BMPFullPath = opf.FileName
+                If BMPFullPath <> "" Then
+                    Try
+                        bmp = System.Drawing.Bitmap.FromFile(BMPFullPath)
+                    Catch
+                        MessageBox.Show("The image could not be opened.")
+                        Exit Sub
+                    End Try
+                    ' Only wider images are stretched; the others are shown at their own size.
+                    Me.Pbimage.SizeMode = If(bmp.Width > Me.Pbimage.Width, PictureBoxSizeMode.StretchImage, PictureBoxSizeMode.Normal)
+                    Dim shown As Image = Me.Pbimage.Image
+                    Me.Pbimage.Image = bmp
+                    If shown IsNot Nothing Then shown.Dispose()
+                End If
             End If
-        End If
+        End Using
     End Sub
     Private Sub BtnSave_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnSave.Click
         ' An unset path is Nothing, which VB compares equal to "", so Save does nothing before an
         ' image is opened.
         If BMPFullPath <> "" Then
-            Dim sav As New SaveFileDialog()
-            sav.InitialDirectory = BMPFullPath
-            sav.Filter = "All Files (*.*)|*.*|Bitmap (*.bmp)| *.bmp|Jpeg (*.jpg)| *.jpg|Gif (*.Gif)| *.Gif|Png (*.Png)| *.Png|MemoryBmp (*.MemoryBmp)| *.MemoryBmp|Tiff (*.Tiff)| *.Tiff|Wmf (*.Wmf)| *.Wmf|Emf (*.Emf)| *.Emf|Exif (*.Exif)| *.Exif"
-            If sav.ShowDialog() = DialogResult.Cancel Then Exit Sub
-            If sav.FileName = "" Then
-                MessageBox.Show("No file was selected.")
-                Exit Sub
-            End If
-            savepath = sav.FileName
-            ' Must build the same name ConvertBMP writes, or the overwrite check tests a different
-            ' file.
-            Dim f As New System.IO.FileInfo(savepath & "." & New ImageFormatConverter().ConvertFromString(SaveImgFormat).ToString())
-            If f.Exists Then
-                MessageBox.Show("This file already exists.")
-                Exit Sub
-            End If
-            selectsave()
+            Using sav As New SaveFileDialog()
+                sav.InitialDirectory = BMPFullPath
+                sav.Filter = "All Files (*.*)|*.*|Bitmap (*.bmp)| *.bmp|Jpeg (*.jpg)| *.jpg|Gif (*.Gif)| *.Gif|Png (*.Png)| *.Png|MemoryBmp (*.MemoryBmp)| *.MemoryBmp|Tiff (*.Tiff)| *.Tiff|Wmf (*.Wmf)| *.Wmf|Emf (*.Emf)| *.Emf|Exif (*.Exif)| *.Exif"
+                If sav.ShowDialog() = DialogResult.Cancel Then Exit Sub
+                If sav.FileName = "" Then
+                    MessageBox.Show("No file was selected.")
+                    Exit Sub
+                End If
+                savepath = sav.FileName
+                ' Must build the same name ConvertBMP writes, or the overwrite check tests a different
+                ' file.
+                Dim f As New System.IO.FileInfo(savepath & "." & New ImageFormatConverter().ConvertFromString(SaveImgFormat).ToString())
+                If f.Exists Then
+                    MessageBox.Show("This file already exists.")
+                    Exit Sub
+                End If
+                selectsave()
+            End Using
         End If
     End Sub
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -77,32 +86,23 @@ Public Class Main
         ' no message.
         Select Case SaveImgFormat
             Case ("Emf")
-                ConvertBMP(BMPFullPath, ImageFormat.Emf)
-                MsgBox("Image Saved")
+                MsgBox(If(ConvertBMP(BMPFullPath, ImageFormat.Emf), "Image Saved", "The image could not be saved."))
             Case ("Exif")
-                ConvertBMP(BMPFullPath, ImageFormat.Exif)
-                MsgBox("Image Saved")
+                MsgBox(If(ConvertBMP(BMPFullPath, ImageFormat.Exif), "Image Saved", "The image could not be saved."))
             Case ("Gif")
-                ConvertBMP(BMPFullPath, ImageFormat.Gif)
-                MsgBox("Image Saved")
+                MsgBox(If(ConvertBMP(BMPFullPath, ImageFormat.Gif), "Image Saved", "The image could not be saved."))
             Case ("Jpeg")
-                ConvertBMP(BMPFullPath, ImageFormat.Jpeg)
-                MsgBox("Image Saved")
+                MsgBox(If(ConvertBMP(BMPFullPath, ImageFormat.Jpeg), "Image Saved", "The image could not be saved."))
             Case ("MemoryBmp")
-                ConvertBMP(BMPFullPath, ImageFormat.MemoryBmp)
-                MsgBox("Image Saved")
+                MsgBox(If(ConvertBMP(BMPFullPath, ImageFormat.MemoryBmp), "Image Saved", "The image could not be saved."))
             Case ("Png")
-                ConvertBMP(BMPFullPath, ImageFormat.Png)
-                MsgBox("Image Saved")
+                MsgBox(If(ConvertBMP(BMPFullPath, ImageFormat.Png), "Image Saved", "The image could not be saved."))
             Case ("Tiff")
-                ConvertBMP(BMPFullPath, ImageFormat.Tiff)
-                MsgBox("Image Saved")
+                MsgBox(If(ConvertBMP(BMPFullPath, ImageFormat.Tiff), "Image Saved", "The image could not be saved."))
             Case ("Wmf")
-                ConvertBMP(BMPFullPath, ImageFormat.Wmf)
-                MsgBox("Image Saved")
+                MsgBox(If(ConvertBMP(BMPFullPath, ImageFormat.Wmf), "Image Saved", "The image could not be saved."))
             Case ("Bmp")
-                ConvertBMP(BMPFullPath, ImageFormat.Bmp)
-                MsgBox("Image Saved")
+                MsgBox(If(ConvertBMP(BMPFullPath, ImageFormat.Bmp), "Image Saved", "The image could not be saved."))
         End Select
     End Sub
 End Class

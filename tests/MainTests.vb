@@ -32,19 +32,26 @@ Public Class MainTests
         Dim wide = form.Pbimage.Image
         Assert.Equal(600, wide.Width)
         Assert.Equal(PictureBoxSizeMode.StretchImage, form.Pbimage.SizeMode)
+        Dim note = IO.Path.Combine(dir, "note.txt")
+        IO.File.WriteAllText(note, "not an image")
+        Assert.Equal({"The image could not be opened."}, Click(form.BtnOpen, note).Messages)
         Assert.Equal(1, Click(form.BtnOpen, Answers.Cancel).Dialogs)
         Assert.Same(wide, form.Pbimage.Image)
     End Sub
 
     <Fact>
-    Public Sub SaveWritesThePickedFormat()
-        Click(form.BtnOpen, Picture(50))
+    Public Sub SaveWritesThePickedFormatAndSaysWhenItCannot()
+        Dim source = Picture(50)
+        Click(form.BtnOpen, source)
         form.LbSaveFormat.SelectedItem = "Png"
         Dim replies = Click(form.BtnSave, IO.Path.Combine(dir, "out"))
         Assert.Equal({"Image Saved"}, replies.Messages)
         Using saved As New Bitmap(IO.Path.Combine(dir, "out.Png"))
             Assert.Equal(ImageFormat.Png, saved.RawFormat)
         End Using
+        IO.File.Delete(source)
+        Assert.Equal({"The image could not be saved."}, Click(form.BtnSave, IO.Path.Combine(dir, "again")).Messages)
+        Assert.False(IO.File.Exists(IO.Path.Combine(dir, "again.Png")))
     End Sub
 
     <Fact>

@@ -11,11 +11,9 @@ Public Class Main
     Public Function ConvertBMP(ByVal BMPFullPath As String, ByVal imgFormat As ImageFormat) As Boolean
         Try
             Using bmp As New Bitmap(BMPFullPath)
-                Dim imgExtension As String = savepath
                 ' For the standard formats ToString gives the name, e.g. savepath "C:\out\pic" with
                 ' Png becomes "C:\out\pic.Png".
-                imgExtension = imgExtension & "." & imgFormat.ToString()
-                bmp.Save(imgExtension, imgFormat)
+                bmp.Save(savepath & "." & imgFormat.ToString(), imgFormat)
             End Using
             Return True
         Catch

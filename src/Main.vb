@@ -46,7 +46,7 @@ Public Class Main
             End If
         End Using
     End Sub
-    Private Sub BtnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnSave.Click
+    Private Sub BtnSave_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnSave.Click
         ' An unset path is Nothing, which VB compares equal to "", so Save does nothing before an
         ' image is opened.
         If BMPFullPath <> "" Then
@@ -70,7 +70,7 @@ Public Class Main
             End Using
         End If
     End Sub
-    Private Sub Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Label1.Text = "Save To " + System.Environment.NewLine + "Image Format"
         ' Setting the index raises SelectedIndexChanged, so SaveImgFormat starts as the first list
         ' item.
